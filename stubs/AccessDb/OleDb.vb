@@ -8,7 +8,8 @@ Namespace Global.System.Data.OleDb
         Public Property ConnectionString As String
 
         Public Sub Open()
-            If Not IO.File.Exists(DataFile()) Then Throw New IO.FileNotFoundException("Could not find file '" & DataFile() & "'.")
+            Dim path As String = DataFile()
+            If Not IO.File.Exists(path) Then Throw New IO.FileNotFoundException("Could not find file '" & path & "'.")
         End Sub
 
         Public Sub Close()
