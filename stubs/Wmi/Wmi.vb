@@ -26,12 +26,16 @@ Public Class Win32_BaseBoard
 End Class
 
 Public Class Win32_Processor
-    ''' <summary>The first processor's family, model and stepping, as hex digits.</summary>
+    ''' <summary>The first processor's family, model and stepping (x86), or its implementer, variant,
+    ''' part and revision (Arm), as hex digits.</summary>
     Public ReadOnly Property ProcessorId As String
         Get
             Dim info As String() = IO.File.ReadAllText("/proc/cpuinfo").Split({vbLf & vbLf}, StringSplitOptions.None)(0).Split(ChrW(10))
-            Dim field = Function(name As String) CInt(info.First(Function(line) line.Split(":"c)(0).Trim() = name).Split(":"c)(1))
-            Return String.Format("{0:X2}{1:X2}{2:X2}", field("cpu family"), field("model"), field("stepping"))
+            Dim field = Function(name As String) info.First(Function(line) line.Split(":"c)(0).Trim() = name).Split(":"c)(1).Trim()
+            If info.Any(Function(line) line.StartsWith("CPU implementer")) Then
+                Return String.Concat({"CPU implementer", "CPU variant", "CPU part", "CPU revision"}.Select(Function(name) field(name).Replace("0x", ""))).ToUpper()
+            End If
+            Return String.Format("{0:X2}{1:X2}{2:X2}", CInt(field("cpu family")), CInt(field("model")), CInt(field("stepping")))
         End Get
     End Property
 End Class
