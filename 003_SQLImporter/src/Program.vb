@@ -27,6 +27,9 @@ Module importer
         ' 240000 ms is 4 minutes. It is set inside the handler, so only the first tick uses the
         ' default interval.
         Timer1.Interval = 240000
+        ' Stopped for the length of the pass, so a message box left open does not let the next
+        ' tick start a second pass. The four minutes count again from the end of the pass.
+        Timer1.Stop()
         Try
             ' Ping waits at most 300 ms. If the host cannot be resolved or the network is down,
             ' Ping throws, and the catch below skips this pass.
@@ -47,6 +50,7 @@ Module importer
         Catch ex As Exception
             ok = 0
         End Try
+        Timer1.Start()
     End Sub
 
     ''' <summary>
@@ -65,14 +69,14 @@ Module importer
     ''' the later sections run. Every cloud row is keyed by IOT_Cus_ID and Plant_ID '1'.
     ''' </summary>
     Private Sub loading()
+        Dim conlocal1 As MySqlConnection = Nothing
+        Dim conlocal2 As MySqlConnection = Nothing
+        Dim conserver As MySqlConnection = Nothing
         Try
-            Dim conlocal1 As MySqlConnection
-            Dim conlocal2 As MySqlConnection
-            Dim conserver As MySqlConnection
             conlocal1 = New MySqlConnection
             conlocal1.ConnectionString = dbproviderlocal
             ' All three connections are opened before any section runs. If any of them fails, the
-            ' outer catch skips the whole pass without a message.
+            ' outer catch reports it and skips the whole pass.
             conlocal1.Open()
             conlocal2 = New MySqlConnection
             conlocal2.ConnectionString = dbproviderlocal2
@@ -90,8 +94,8 @@ Module importer
             adp1 = New MySqlDataAdapter(sql1, conlocal1)
             adp1.Fill(mydata1, "tbl1")
             ' The customer ID is escaped once here and then spliced directly into every cloud
-            ' query. Table1 must have at least one row, or this line throws and the whole pass
-            ' ends silently in the outer catch.
+            ' query. Table1 must have at least one row, or this line throws and the outer catch
+            ' reports it and skips the whole pass.
             customerclientid = MySqlHelper.EscapeString(mydata1.Tables("tbl1").Rows(0).Item("Field36"))
             '''''''''''''''''''''''''''   table4  ''''''''''''''''''''''
             Try
@@ -112,7 +116,7 @@ Module importer
                     Dim sql5 As [String]
                     ' Takes the row whose Field1 equals the local row count as the newest record.
                     ' This relies on Field1 numbering the rows 1 to n without gaps. If no row
-                    ' matches, Rows(0) throws and the catch below drops the section silently.
+                    ' matches, Rows(0) throws and the catch below reports it and ends the section.
                     sql5 = "SELECT * FROM Table18 Where Field1 = '" & lctable18cnt & "' ORDER BY ID ASC "
                     Dim adp6 As MySqlDataAdapter
                     adp6 = New MySqlDataAdapter(sql5, conlocal1)
@@ -159,8 +163,8 @@ Module importer
                             Next
                         Else
                             ' The first row of the range is already on the cloud, so only its Qty
-                            ' is refreshed. If the range is empty, Rows(0) throws and the section
-                            ' ends silently.
+                            ' is refreshed. If the range is empty, Rows(0) throws and the catch
+                            ' below reports it and ends the section.
                             sql3 = "UPDATE table4 SET " & "Qty   = '" & SqlText(mydata2.Tables("tbl18").Rows(0).Item("Field21")) & "' WHERE IOT_Cus_ID = '" & customerclientid & "'   and    category = '" & "Plant" & "'   and    " & "Plant_ID = '" & "1" & "' and Docket_No = '" & SqlText(mydata2.Tables("tbl18").Rows(0).Item("Field1")) & "'"
                             Dim cmd7 As New MySqlCommand(sql3, conserver)
                             cmd7.ExecuteNonQuery()
@@ -181,11 +185,11 @@ Module importer
                         End If
 
                     Catch ex As Exception
-
+                        MsgBox(ex.ToString())
                     End Try
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.ToString())
             End Try
             ''''''''''''''''''' table 5''''''''''''''''''''''''''''''''''''''
             Try
@@ -274,9 +278,8 @@ Module importer
                         End If
 
                     Catch ex As Exception
-                        ' MsgBox blocks the rest of this pass until it is dismissed. Because it is
-                        ' modal, it still pumps messages, so Timer1 can raise another Tick and
-                        ' start a second pass while the box is open.
+                        ' MsgBox blocks the rest of this pass until it is dismissed. Timer1 is
+                        ' stopped meanwhile, so no second pass starts while the box is open.
                         MsgBox(ex.ToString())
                     End Try
 
@@ -476,13 +479,13 @@ Module importer
                 MsgBox(ex.ToString())
 
             End Try
-            ' The connections are closed only when the pass reaches this point.
-            conlocal2.Close
-            conserver.Close()
-            conlocal1.Close()
-
         Catch ex As Exception
-
+            MsgBox(ex.ToString())
+        Finally
+            ' Closed however the pass ends; a connection not yet made is Nothing.
+            conlocal2?.Close
+            conserver?.Close()
+            conlocal1?.Close()
         End Try
 
     End Sub
