@@ -193,48 +193,48 @@ Module importer
             End Try
             ''''''''''''''''''' table 5''''''''''''''''''''''''''''''''''''''
             Try
-                ' servercount5 holds the highest local ID from table7, and lcinwardcm holds the
+                ' lcinwardid holds the highest local ID from table7, and serverinwardid holds the
                 ' highest local_id already on the cloud.
-                Dim lcinwardcm, servercount5
+                Dim serverinwardid, lcinwardid
 
                 sql1 = "SELECT ID FROM table7 ORDER BY ID desc Limit  1"
                 Dim cmd11 As New MySqlCommand(sql1, conlocal2)
-                servercount5 = cmd11.ExecuteScalar()
+                lcinwardid = cmd11.ExecuteScalar()
                 sql2 = "SELECT local_id FROM table5 where IOT_Cus_ID = '" & customerclientid & "' and category = 'Inward' and Plant_ID = '1' order by local_id desc Limit 1"
                 Dim cmd12 As New MySqlCommand(sql2, conserver)
                 ' ExecuteScalar returns Nothing when the cloud has no Inward rows for this plant.
                 ' Late-bound comparison treats Nothing as 0, so the insert-all branch below runs.
-                lcinwardcm = cmd12.ExecuteScalar()
+                serverinwardid = cmd12.ExecuteScalar()
 
                 ' Equal highest IDs mean no new rows. The newest row is re-read and its quantity
                 ' columns are refreshed on the cloud, but its status and date are not.
-                If servercount5 = lcinwardcm Then
+                If lcinwardid = serverinwardid Then
                     Dim mydata6 As New DataSet
                     Dim sql5 As [String]
-                    sql5 = "SELECT * FROM Table7 Where ID = '" & servercount5 & "' ORDER BY ID DESC Limit  1 "
+                    sql5 = "SELECT * FROM Table7 Where ID = '" & lcinwardid & "' ORDER BY ID DESC Limit  1 "
                     Dim adp6 As MySqlDataAdapter
                     adp6 = New MySqlDataAdapter(sql5, conlocal2)
                     adp6.Fill(mydata6, "tbl18")
 
                     ' Local Field4 to Field24 map in order to the 21 columns agg1 to ice3.
-                    sql1 = "UPDATE table5 SET " & "agg1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field4")) & "' , agg2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field5")) & "' , agg3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field6")) & "' , agg4 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field7")) & "' , agg5 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field8")) & "' , agg6 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field9")) & "' , cem1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field10")) & "' , cem2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field11")) & "' , cem3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field12")) & "' , cem4 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field13")) & "' , cem5 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field14")) & "' , cem6 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field15")) & "' , wat1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field16")) & "' , wat2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field17")) & "' , wat3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field18")) & "' , admix1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field19")) & "' , admix2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field20")) & "' , admix3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field21")) & "' , ice1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field22")) & "' , ice2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field23")) & "' , ice3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field24")) & "' where IOT_Cus_ID = '" & customerclientid & "' and Category = '" & "Inward" & "'   and    " & "Plant_ID = '" & "1" & "' and local_id = '" & servercount5 & "'"
+                    sql1 = "UPDATE table5 SET " & "agg1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field4")) & "' , agg2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field5")) & "' , agg3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field6")) & "' , agg4 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field7")) & "' , agg5 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field8")) & "' , agg6 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field9")) & "' , cem1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field10")) & "' , cem2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field11")) & "' , cem3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field12")) & "' , cem4 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field13")) & "' , cem5 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field14")) & "' , cem6 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field15")) & "' , wat1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field16")) & "' , wat2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field17")) & "' , wat3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field18")) & "' , admix1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field19")) & "' , admix2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field20")) & "' , admix3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field21")) & "' , ice1 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field22")) & "' , ice2 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field23")) & "' , ice3 = '" & SqlText(mydata6.Tables("tbl18").Rows(0).Item("Field24")) & "' where IOT_Cus_ID = '" & customerclientid & "' and Category = '" & "Inward" & "'   and    " & "Plant_ID = '" & "1" & "' and local_id = '" & lcinwardid & "'"
                     Dim cmd7 As New MySqlCommand(sql1, conserver)
                     cmd7.ExecuteNonQuery
-                ElseIf servercount5 > lcinwardcm Then
+                ElseIf lcinwardid > serverinwardid Then
                     Try
                         Dim mydata4 As New DataSet
                         Dim sql4 As [String]
                         ' Between includes both ends. For example, a cloud maximum of 40 and a
                         ' local maximum of 43 select IDs 40 to 43. Row 0 (ID 40) is already on the
                         ' cloud, so it is updated, and IDs 41 to 43 are inserted.
-                        sql4 = "SELECT * FROM Table7 Where ID Between '" & lcinwardcm & "' and '" & servercount5 & "'" & "ORDER BY ID ASC "
+                        sql4 = "SELECT * FROM Table7 Where ID Between '" & serverinwardid & "' and '" & lcinwardid & "'" & "ORDER BY ID ASC "
                         Dim adp4 As MySqlDataAdapter
                         adp4 = New MySqlDataAdapter(sql4, conlocal2)
                         adp4.Fill(mydata4, "tbl18")
                         Dim count As Integer = mydata4.Tables("tbl18").Rows.Count
                         ' Nothing exists on the cloud for this category, so every selected row is
                         ' inserted.
-                        If lcinwardcm = 0 Then
+                        If serverinwardid = 0 Then
                             For count1 As Integer = 0 To count - 1 Step 1
                                 Dim dt As String = mydata4.Tables("tbl18").Rows(count1).Item("Field33")
                                 Dim t As DateTime = DateTime.Parse(dt)
@@ -291,22 +291,22 @@ Module importer
             ' Runs after the inward section so that rows inserted earlier in this pass already
             ' exist on the cloud and can receive their status.
             Try
-                Dim lcinwardcm8, servercount8
+                Dim serverdeletedcnt, lcdeletedcnt
 
                 ' Field3 holds the local status of an inward entry. The same field supplies status
                 ' when entries are inserted, so the 'deleted' mark carries over unchanged.
                 sql1 = "SELECT COUNT(*) FROM table7 Where Field3 = 'deleted'"
                 Dim cmd11 As New MySqlCommand(sql1, conlocal2)
-                servercount8 = cmd11.ExecuteScalar()
+                lcdeletedcnt = cmd11.ExecuteScalar()
                 sql2 = "SELECT COUNT(*) FROM table5 where IOT_Cus_ID = '" & customerclientid & "' and category = 'Inward' and Plant_ID = '1' and status = 'deleted'"
                 Dim cmd12 As New MySqlCommand(sql2, conserver)
-                lcinwardcm8 = cmd12.ExecuteScalar()
+                serverdeletedcnt = cmd12.ExecuteScalar()
 
                 ' Equal counts mean every local deletion is already reflected on the cloud, so
                 ' there is nothing to send.
-                If servercount8 = lcinwardcm8 Then
+                If lcdeletedcnt = serverdeletedcnt Then
 
-                ElseIf servercount8 > lcinwardcm8 Then
+                ElseIf lcdeletedcnt > serverdeletedcnt Then
 
                     Try
                         Dim mydata8 As New DataSet
@@ -344,45 +344,45 @@ Module importer
             Try
                 ' Outward entries come from table15 in the batching database (conlocal1), while
                 ' inward entries come from table7 in batching2.
-                Dim lcoutwardcm, servercount1
+                Dim serveroutwardid, lcoutwardid
 
                 sql3 = "SELECT ID FROM table15 ORDER BY ID desc Limit  1"
                 Dim cmd11 As New MySqlCommand(sql3, conlocal1)
-                servercount1 = cmd11.ExecuteScalar()
+                lcoutwardid = cmd11.ExecuteScalar()
 
                 ' An empty result comes back as Nothing and is compared as 0, which sends every
                 ' local outward row.
                 sql2 = "SELECT local_id FROM table5 where IOT_Cus_ID = '" & customerclientid & "' and category = 'Outward' and Plant_ID = '1' order by local_id desc Limit 1"
                 Dim cmd12 As New MySqlCommand(sql2, conserver)
-                lcoutwardcm = cmd12.ExecuteScalar()
+                serveroutwardid = cmd12.ExecuteScalar()
 
-                If servercount1 = lcoutwardcm Then
+                If lcoutwardid = serveroutwardid Then
                     Dim mydata9 As New DataSet
                     Dim sql9 As [String]
-                    sql9 = "SELECT * FROM table15 Where ID = '" & servercount1 & "' ORDER BY ID DESC Limit  1 "
+                    sql9 = "SELECT * FROM table15 Where ID = '" & lcoutwardid & "' ORDER BY ID DESC Limit  1 "
                     Dim adp9 As MySqlDataAdapter
                     adp9 = New MySqlDataAdapter(sql9, conlocal1)
                     adp9.Fill(mydata9, "tbl18")
 
                     ' Outward rows map Field10 to Field30 in order to agg1 to ice3, which is
                     ' offset by 6 from the inward mapping.
-                    sql3 = "UPDATE table5 SET " & "agg1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field10")) & "' , agg2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field11")) & "' , agg3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field12")) & "' , agg4 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field13")) & "' , agg5 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field14")) & "' , agg6 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field15")) & "' , cem1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field16")) & "' , cem2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field17")) & "' , cem3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field18")) & "' , cem4 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field19")) & "' , cem5 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field20")) & "' , cem6 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field21")) & "' , wat1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field22")) & "' , wat2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field23")) & "' , wat3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field24")) & "' , admix1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field25")) & "' , admix2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field26")) & "' , admix3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field27")) & "' , ice1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field28")) & "' , ice2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field29")) & "' , ice3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field30")) & "' where IOT_Cus_ID = '" & customerclientid & "' and Category = '" & "Outward" & "'   and    " & "Plant_ID = '" & "1" & "' and local_id = '" & servercount1 & "'"
+                    sql3 = "UPDATE table5 SET " & "agg1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field10")) & "' , agg2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field11")) & "' , agg3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field12")) & "' , agg4 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field13")) & "' , agg5 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field14")) & "' , agg6 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field15")) & "' , cem1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field16")) & "' , cem2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field17")) & "' , cem3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field18")) & "' , cem4 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field19")) & "' , cem5 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field20")) & "' , cem6 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field21")) & "' , wat1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field22")) & "' , wat2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field23")) & "' , wat3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field24")) & "' , admix1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field25")) & "' , admix2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field26")) & "' , admix3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field27")) & "' , ice1 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field28")) & "' , ice2 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field29")) & "' , ice3 = '" & SqlText(mydata9.Tables("tbl18").Rows(0).Item("Field30")) & "' where IOT_Cus_ID = '" & customerclientid & "' and Category = '" & "Outward" & "'   and    " & "Plant_ID = '" & "1" & "' and local_id = '" & lcoutwardid & "'"
                     Dim cmd9 As New MySqlCommand(sql3, conserver)
                     cmd9.ExecuteNonQuery
 
-                ElseIf servercount1 > lcoutwardcm Then
+                ElseIf lcoutwardid > serveroutwardid Then
 
                     Try
                         Dim mydata6 As New DataSet
                         Dim sql5 As [String]
-                        sql5 = "SELECT * FROM table15 Where ID Between '" & lcoutwardcm & "' and '" & servercount1 & "'" & "ORDER BY ID ASC "
+                        sql5 = "SELECT * FROM table15 Where ID Between '" & serveroutwardid & "' and '" & lcoutwardid & "'" & "ORDER BY ID ASC "
                         Dim adp6 As MySqlDataAdapter
                         adp6 = New MySqlDataAdapter(sql5, conlocal1)
                         adp6.Fill(mydata6, "tbl18")
                         Dim count As Integer = mydata6.Tables("tbl18").Rows.Count
                         ' Nothing exists on the cloud for Outward, so every selected row is
                         ' inserted.
-                        If lcoutwardcm = 0 Then
+                        If serveroutwardid = 0 Then
                             For count1 As Integer = 0 To count - 1 Step 1
                                 Dim dt As String = mydata6.Tables("tbl18").Rows(count1).Item("Field32")
                                 Dim t As DateTime = DateTime.Parse(dt)
