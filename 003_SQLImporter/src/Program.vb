@@ -86,7 +86,7 @@ Module importer
             conserver.Open()
 
             Dim mydata1 As New DataSet
-            Dim sql1, sql2, sql3 As [String]
+            Dim sql1, sql2, sql3 As String
             ' Row 0 of this table is used again in the configuration section at the end of the
             ' pass.
             sql1 = "SELECT * FROM Table1 ORDER BY ID ASC "
@@ -113,7 +113,7 @@ Module importer
                 servertable18cnt = cmd2.ExecuteScalar
                 If lctable18cnt = servertable18cnt Then
                     Dim mydata6 As New DataSet
-                    Dim sql5 As [String]
+                    Dim sql5 As String
                     ' Takes the row whose Field1 equals the local row count as the newest record.
                     ' This relies on Field1 numbering the rows 1 to n without gaps. If no row
                     ' matches, Rows(0) throws and the catch below reports it and ends the section.
@@ -130,7 +130,7 @@ Module importer
 
                     Try
                         Dim mydata2 As New DataSet
-                        Dim sql4 As [String]
+                        Dim sql4 As String
                         ' Between includes both ends. For example, a server count of 10 and a
                         ' local count of 13 select Field1 10 to 13, which is 4 rows. Row 0 (Field1
                         ' 10) is already on the cloud and is updated, and the other 3 are
@@ -210,7 +210,7 @@ Module importer
                 ' columns are refreshed on the cloud, but its status and date are not.
                 If lcinwardid = serverinwardid Then
                     Dim mydata6 As New DataSet
-                    Dim sql5 As [String]
+                    Dim sql5 As String
                     sql5 = "SELECT * FROM Table7 Where ID = '" & lcinwardid & "' ORDER BY ID DESC Limit  1 "
                     Dim adp6 As MySqlDataAdapter
                     adp6 = New MySqlDataAdapter(sql5, conlocal2)
@@ -223,7 +223,7 @@ Module importer
                 ElseIf lcinwardid > serverinwardid Then
                     Try
                         Dim mydata4 As New DataSet
-                        Dim sql4 As [String]
+                        Dim sql4 As String
                         ' Between includes both ends. For example, a cloud maximum of 40 and a
                         ' local maximum of 43 select IDs 40 to 43. Row 0 (ID 40) is already on the
                         ' cloud, so it is updated, and IDs 41 to 43 are inserted.
@@ -310,7 +310,7 @@ Module importer
 
                     Try
                         Dim mydata8 As New DataSet
-                        Dim sql5 As [String]
+                        Dim sql5 As String
                         ' Every deleted row is sent again, not only the new ones. Setting status
                         ' to the same value again leaves a row unchanged. A row that is not yet on
                         ' the cloud matches nothing, and its UPDATE affects zero rows.
@@ -358,7 +358,7 @@ Module importer
 
                 If lcoutwardid = serveroutwardid Then
                     Dim mydata9 As New DataSet
-                    Dim sql9 As [String]
+                    Dim sql9 As String
                     sql9 = "SELECT * FROM table15 Where ID = '" & lcoutwardid & "' ORDER BY ID DESC Limit  1 "
                     Dim adp9 As MySqlDataAdapter
                     adp9 = New MySqlDataAdapter(sql9, conlocal1)
@@ -374,7 +374,7 @@ Module importer
 
                     Try
                         Dim mydata6 As New DataSet
-                        Dim sql5 As [String]
+                        Dim sql5 As String
                         sql5 = "SELECT * FROM table15 Where ID Between '" & serveroutwardid & "' and '" & lcoutwardid & "'" & "ORDER BY ID ASC "
                         Dim adp6 As MySqlDataAdapter
                         adp6 = New MySqlDataAdapter(sql5, conlocal1)
@@ -432,7 +432,7 @@ Module importer
                 If ctable6 = 1 Then
 
                     Dim mydata7 As New DataSet
-                    Dim sql7 As [String]
+                    Dim sql7 As String
                     sql7 = "SELECT * FROM table13 ORDER BY ID ASC "
                     Dim adp7 As MySqlDataAdapter
                     adp7 = New MySqlDataAdapter(sql7, conlocal1)
@@ -450,7 +450,7 @@ Module importer
                 ElseIf ctable6 = 0 Then
                     Try
                         Dim mydata7 As New DataSet
-                        Dim sql7 As [String]
+                        Dim sql7 As String
                         sql7 = "SELECT * FROM table13 ORDER BY ID ASC "
                         Dim adp7 As MySqlDataAdapter
                         adp7 = New MySqlDataAdapter(sql7, conlocal1)
